@@ -1,0 +1,29 @@
+#!/usr/bin/env bash
+# Installs what MPMessenger needs (Debian, as root), points the names the code uses at this machine,
+# builds the program, its tests and stand-ins, and starts Xvfb on :99, the mail server stand-in on
+# 127.0.0.1:25 and the update server on 127.0.0.1:80. Safe to run again.
+set -e
+cd "$(dirname "$0")"
+run=/tmp/mpmessenger
+apt-get update
+DEBIAN_FRONTEND=noninteractive apt-get install -y mono-complete xvfb fonts-wqy-microhei python3 openssl
+grep -q ' smtp.exmail.qq.com' /etc/hosts || echo '127.0.0.1 www.baidu.com smtp.exmail.qq.com updates.example' >> /etc/hosts
+mkdir -p $run/mail $run/updates
+if [ ! -f $run/cert.pfx ]; then
+  openssl req -x509 -newkey rsa:2048 -nodes -days 365 -keyout $run/key.pem -out $run/cert.pem \
+    -subj /CN=smtp.exmail.qq.com -addext subjectAltName=DNS:smtp.exmail.qq.com
+  openssl pkcs12 -export -in $run/cert.pem -inkey $run/key.pem -out $run/cert.pfx -passout pass: \
+    -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1
+  cert-sync --user $run/cert.pem
+fi
+[ -f $run/updates/shoujixinshi.txt ] || printf '手机信使 V1' | iconv -f UTF-8 -t GB2312 > $run/updates/shoujixinshi.txt
+dotnet build tests/Tests.vbproj
+dotnet build stubs/MailServer/MailServer.vbproj
+pgrep -x Xvfb > /dev/null || (setsid Xvfb :99 -screen 0 1024x768x24 > /dev/null 2>&1 &)
+pgrep -f MailServer.exe > /dev/null ||
+  (setsid mono stubs/MailServer/bin/Debug/net48/MailServer.exe $run/mail $run/cert.pfx >> $run/mail.log 2>&1 &)
+pgrep -f 'http.server 80' > /dev/null ||
+  (setsid python3 -m http.server 80 --bind 127.0.0.1 --directory $run/updates >> $run/updates.log 2>&1 &)
+for port in 25 80; do
+  for _ in $(seq 50); do (: < /dev/tcp/127.0.0.1/$port) 2> /dev/null && break; sleep 0.2; done
+done
