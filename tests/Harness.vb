@@ -5,6 +5,7 @@
 Module Harness
 
     Public Const RunFolder As String = "/tmp/mpmessenger"
+    Public Const AddressHint As String = "在此输入手机邮箱地址"
     Public Const RegistryKey As String = "Software\ExampleSoft\MPMessenger"
     Public ReadOnly BrowserLog As String = If(Environment.GetEnvironmentVariable("BROWSER_LOG"), RunFolder & "/browser.log")
 

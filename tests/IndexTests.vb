@@ -2,9 +2,6 @@
 ' and the help button.
 Public Class IndexTests
 
-    Private Const SubjectHint As String = "相当于邮件标题，可忽略不写"
-    Private Const AddressHint As String = "在此输入手机邮箱地址"
-
     <Fact>
     Public Sub TheApplicationStartsWithIndex()
         Dim application As New Global.MPMessenger.My.MyApplication()
