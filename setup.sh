@@ -24,6 +24,7 @@ pgrep -f MailServer.exe > /dev/null ||
   (setsid mono stubs/MailServer/bin/Debug/net48/MailServer.exe $run/mail $run/cert.pfx >> $run/mail.log 2>&1 &)
 pgrep -f 'http.server 80' > /dev/null ||
   (setsid python3 -m http.server 80 --bind 127.0.0.1 --directory $run/updates >> $run/updates.log 2>&1 &)
+for _ in $(seq 50); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.2; done
 for port in 25 80; do
   for _ in $(seq 50); do (: < /dev/tcp/127.0.0.1/$port) 2> /dev/null && break; sleep 0.2; done
 done
