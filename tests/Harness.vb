@@ -45,7 +45,7 @@ Module Harness
     End Sub
 
     Private Sub Answer(sender As Object, e As EventArgs)
-        For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) Not TypeOf f Is index).ToList()
+        For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) Not TypeOf f Is index AndAlso f.DialogResult = DialogResult.None).ToList()
             Asked.Add(box.Text)
             box.DialogResult = If(Answers.ContainsKey(box.Text), Answers(box.Text), DialogResult.No)
         Next
