@@ -58,8 +58,9 @@ Module Harness
 
     ' Whether the browser stand-in was handed the address since the last Open.
     Public Function Browsed(address As String) As Boolean
-        Pump(Function() File.Exists(BrowserLog) AndAlso File.ReadAllText(BrowserLog).Contains(address), 3000)
-        Return File.Exists(BrowserLog) AndAlso File.ReadAllText(BrowserLog).Contains(address)
+        Dim seen = Function() File.Exists(BrowserLog) AndAlso File.ReadAllText(BrowserLog).Contains(address)
+        Pump(seen, 3000)
+        Return seen()
     End Function
 
 End Module
