@@ -5,8 +5,13 @@
 set -e
 cd "$(dirname "$0")"
 run=/tmp/mpmessenger
+# Mono comes from Debian 13 (trixie): Debian 12's Mono 6.8 cannot open a URL. The pin keeps every
+# other package on the machine's own release.
+awk '/^$/ { exit } /^Suites:/ { $0 = "Suites: trixie" } 1' /etc/apt/sources.list.d/debian.sources > /etc/apt/sources.list.d/trixie.sources
+printf 'Package: *\nPin: release n=trixie\nPin-Priority: 100\n' > /etc/apt/preferences.d/trixie
 apt-get update
-DEBIAN_FRONTEND=noninteractive apt-get install -y mono-complete xvfb fonts-wqy-microhei python3 openssl
+DEBIAN_FRONTEND=noninteractive apt-get install -y xvfb fonts-wqy-microhei python3 openssl
+DEBIAN_FRONTEND=noninteractive apt-get install -y -t trixie mono-complete
 grep -q ' smtp.exmail.qq.com' /etc/hosts || echo '127.0.0.1 www.baidu.com smtp.exmail.qq.com updates.example' >> /etc/hosts
 mkdir -p $run/mail $run/updates
 if [ ! -f $run/cert.pfx ]; then

@@ -1,5 +1,5 @@
-' The form's own jobs: the start, the hint texts, the first run, the saved address, the body's keys
-' and the help button.
+' The form's own jobs: the start, the hint texts, the first run, the saved address, the body's keys,
+' the carriers' web mail and the help button.
 Public Class IndexTests
 
     <Fact>
@@ -30,8 +30,9 @@ Public Class IndexTests
 
     <Fact>
     Public Sub AFirstRunAsksOnceAndStoresOk()
-        Using form = Open(True, "需要帮助吗？", DialogResult.No, "欢迎联系作者", DialogResult.OK)
+        Using form = Open(True, "需要帮助吗？", DialogResult.Yes, "欢迎联系作者", DialogResult.OK)
             Assert.Equal({"需要帮助吗？", "欢迎联系作者"}, Asked)
+            Assert.True(Browsed("http://shoujixinshi.example"))
             Assert.Equal("ok", Registry.CurrentUser.OpenSubKey(RegistryKey).GetValue("ok"))
         End Using
         Using form = Open(False)
@@ -63,6 +64,21 @@ Public Class IndexTests
             Assert.Equal("此处换行后可能并不会在手机上也显示换行,建议用空格分割信息", form.zhuangtai.Text)
             Raise(form.zhengwen, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.A))
             Assert.Equal(form.zhengwen.Text.Length, form.zhengwen.SelectionLength)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachToolbarButtonOpensItsCarriersMail()
+        Using form = Open(False)
+            Dim pages As New Dictionary(Of ToolStripButton, String) From {
+                {form.ToolStripButton1, "http://mail.10086.cn/"},
+                {form.ToolStripButton2, "http://mail.wo.com.cn/"},
+                {form.ToolStripButton3, "http://mail.189.cn/"}}
+            For Each page In pages
+                File.Delete(BrowserLog)
+                page.Key.PerformClick()
+                Assert.True(Browsed(page.Value))
+            Next
         End Using
     End Sub
 

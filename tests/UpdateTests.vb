@@ -7,8 +7,9 @@ Public Class UpdateTests
     Public Sub ANewerVersionIsOfferedAndTheFormCloses()
         Try
             Publish("手机信使 V2")
-            Dim form = Open(False, "有新版本了", DialogResult.No)
+            Dim form = Open(False, "有新版本了", DialogResult.Yes)
             Assert.Equal({"有新版本了"}, Asked)
+            Assert.True(Browsed("http://shoujixinshi.example"))
             Assert.True(form.IsDisposed)
         Finally
             Publish("手机信使 V1")
