@@ -164,11 +164,13 @@ Public Class index
             shibaiyuanyin = ex.Message
 
             Message.Dispose()
+            client.Dispose()
 
             Return False
         End Try
 
         Message.Dispose()
+        client.Dispose()
 
         Return True
     End Function
@@ -245,9 +247,9 @@ Public Class index
             End With
             tString = System.Text.Encoding.GetEncoding("gb2312").GetString(body, 0, body.Length)
 
-            ' Any difference from the window title counts as a new version, including a trailing
-            ' newline in the downloaded file.
-            If tString <> metext Then
+            ' Any difference from the window title, apart from whitespace around the downloaded
+            ' version such as a trailing newline, counts as a new version.
+            If tString.Trim() <> metext Then
                 xinbanben = True
             End If
 

@@ -23,12 +23,18 @@ Public Class UpdateTests
             Assert.True(form.Visible)
         End Using
         Try
+            Publish("手机信使 V1" & vbCrLf)
+            Using form = Open(False)
+                Assert.Empty(Asked)
+                Assert.True(form.Visible)
+            End Using
             Run("pkill -f 'http.server 80'; sleep 0.5")
             Using form = Open(False)
                 Assert.Empty(Asked)
                 Assert.True(form.Visible)
             End Using
         Finally
+            Publish("手机信使 V1")
             Run("(setsid python3 -m http.server 80 --bind 127.0.0.1 --directory " & UpdateFolder & " >> " & RunFolder & "/updates.log 2>&1 &); sleep 1")
         End Try
     End Sub
