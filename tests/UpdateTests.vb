@@ -18,25 +18,23 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub TheSameVersionOrNoServerLeavesTheFormOpen()
-        Using form = Open(False)
-            Assert.Empty(Asked)
-            Assert.True(form.Visible)
-        End Using
+        NothingIsOfferedAndTheFormStaysOpen()
         Try
             Publish("手机信使 V1" & vbCrLf)
-            Using form = Open(False)
-                Assert.Empty(Asked)
-                Assert.True(form.Visible)
-            End Using
+            NothingIsOfferedAndTheFormStaysOpen()
             Run("pkill -f 'http.server 80'; sleep 0.5")
-            Using form = Open(False)
-                Assert.Empty(Asked)
-                Assert.True(form.Visible)
-            End Using
+            NothingIsOfferedAndTheFormStaysOpen()
         Finally
             Publish("手机信使 V1")
             Run("(setsid python3 -m http.server 80 --bind 127.0.0.1 --directory " & UpdateFolder & " >> " & RunFolder & "/updates.log 2>&1 &); sleep 1")
         End Try
+    End Sub
+
+    Private Sub NothingIsOfferedAndTheFormStaysOpen()
+        Using form = Open(False)
+            Assert.Empty(Asked)
+            Assert.True(form.Visible)
+        End Using
     End Sub
 
     Private Sub Publish(version As String)
